@@ -140,6 +140,8 @@ Partial Public Class _subjects
     End Sub
 
     Protected Sub cmdReset_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdReset.Click
+        lblMsg.Text = ""
+        Reset_Text()
     End Sub
 
     Protected Sub cmdSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSearch.Click
