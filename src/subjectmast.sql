@@ -1,0 +1,4 @@
+CREATE TABLE IF NOT EXISTS subjectmast (
+  SubjectCode CHAR(3) NOT NULL PRIMARY KEY,
+  SubjectDesc VARCHAR(50) NOT NULL
+);
