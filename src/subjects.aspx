@@ -1,9 +1,7 @@
 <%@ Page AutoEventWireup="false" CodeBehind="Subjects.aspx.vb" Inherits="_subjects" %>
 <!DOCTYPE html>
 <html>
-<head runat="server">
-    <title>Subjects Entry</title>
-</head>
+<head runat="server"></head>
 <body>
     <form id="form1" runat="server">
         <%= mUserPanel %>
