@@ -23,10 +23,11 @@ Public Class SubjectsTests
         Return page.Rows
     End Function
 
-    Private Sub Pick()
-        Find()
+    ''' <summary>Finds the prefix's subjects and picks the first; returns the rows found.</summary>
+    Private Function Pick() As String()()
+        Pick = Find()
         page.Post("__EVENTTARGET", "GV", "__EVENTARGUMENT", "Select$0")
-    End Sub
+    End Function
 
     Private Sub AssertInsertMode()
         Assert.Equal("", page.Field("TextBox1"))
@@ -65,8 +66,7 @@ Public Class SubjectsTests
         Add(prefix & " Name")
         Add("  " & prefix.ToUpper() & " NAME  ")
         Assert.Equal("Duplicate Record, Please Try Again!", page.Message)
-        Assert.Single(Find())
-        page.Post("__EVENTTARGET", "GV", "__EVENTARGUMENT", "Select$0")
+        Assert.Single(Pick())
         page.Post("cmdSubmit", "Update")
         Assert.Equal("Update Successfully", page.Message)
     End Sub
@@ -97,8 +97,7 @@ Public Class SubjectsTests
     Public Sub PickedSubjectUpdates()
         SignIn()
         Add(prefix & " old")
-        Dim code = Find()(0)(0)
-        page.Post("__EVENTTARGET", "GV", "__EVENTARGUMENT", "Select$0")
+        Dim code = Pick()(0)(0)
         Assert.Equal(code, page.Field("TextBox1"))
         Assert.Equal(prefix & " old", page.Field("TextBox2"))
         Assert.Equal("Update", page.Field("cmdSubmit"))
