@@ -8,14 +8,15 @@ Partial Public Class _subjects
     Private MySqlCmd As MySqlCommand
     Dim objDataClass As New myDataClass
     ''' <summary>
-    ''' These fields are Shared, so the sort state and the loaded view outlive a single request.
-    ''' Sorting, paging and filtering rebind from MyDataView without re-querying, and that needs
-    ''' cmdSearch to have filled it first.
+    ''' Page_Load takes the sort state and the loaded view from the user's session and
+    ''' Page_PreRender puts them back, so they outlive a single request without being shared
+    ''' between users. Sorting, paging and filtering rebind from MyDataView without re-querying,
+    ''' and that needs cmdSearch to have filled it first.
     ''' </summary>
-    Private Shared mSort As String
-    Private Shared mOrder As String
-    Private Shared MyDataView As DataView
-    Private Shared MyErrno As Integer
+    Private mSort As String
+    Private mOrder As String
+    Private MyDataView As DataView
+    Private MyErrno As Integer
     Public mpassUserType As String
     Public mPassUserCode As String
     Public mpassUesrName As String
@@ -33,6 +34,9 @@ Partial Public Class _subjects
         mUserPanel = objDataClass.DynamicMenuList(Session("Login"))
 
         Set_Variable()
+        mSort = Session("mSort")
+        mOrder = Session("mOrder")
+        MyDataView = Session("MyDataView")
 
         Title = "Subjects Entry"
 
@@ -46,6 +50,11 @@ Partial Public Class _subjects
             Search_Populate()
             lblMsg.Text = ""
         End If
+    End Sub
+    Protected Sub Page_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PreRender
+        Session("mSort") = mSort
+        Session("mOrder") = mOrder
+        Session("MyDataView") = MyDataView
     End Sub
     Sub Set_Variable()
         mpassUserType = Session("mpassUserType")
@@ -84,8 +93,8 @@ Partial Public Class _subjects
         Try
             UpdateStatus = False
             ' The name check ignores case and surrounding spaces, and it skips the record's own
-            ' code, so saving an unchanged name passes. An exception also returns False, but shows
-            ' no message.
+            ' code, so saving an unchanged name passes. An exception also returns False, with its
+            ' message.
             If objDataClass.DuplicateChecking("Select SubjectCode from subjectmast where Upper(Trim(SubjectDesc))='" & MySqlHelper.EscapeString(UCase(Trim(TextBox2.Text))) & "' and SubjectCode<>'" & MySqlHelper.EscapeString(TextBox1.Text) & "'") = 1 Then
                 lblMsg.Text = "Duplicate Record, Please Try Again!"
                 TextBox2.Focus()
@@ -94,9 +103,11 @@ Partial Public Class _subjects
             UpdateStatus = True
         Catch ex As Exception
             UpdateStatus = False
+            lblMsg.Text = "Record Update Operation - Error:" & Err.Description
         End Try
     End Function
     Protected Sub cmdSubmit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSubmit.Click
+        If Not IsValid Then Exit Sub
         Try
             If UpdateStatus() = True Then
                 ' Insert or update mode comes from the button caption, which Reset_Text and

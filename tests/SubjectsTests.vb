@@ -1,7 +1,6 @@
 ''' <summary>
-''' One test a job of the Subjects page, run against the started site. The page keeps its grid
-''' data in Shared fields, so these stay in one class, which xunit runs one test at a time. Each
-''' test names its subjects with a prefix of its own and finds them again through the filter.
+''' One test a job of the Subjects page, run against the started site. Each test names its
+''' subjects with a prefix of its own and finds them again through the filter.
 ''' </summary>
 Public Class SubjectsTests
     Private ReadOnly page As New Browser
@@ -49,6 +48,8 @@ Public Class SubjectsTests
     <Fact>
     Public Sub InsertGivesConsecutiveCodes()
         SignIn()
+        Add("")
+        Assert.Equal("", page.Message)
         Add(prefix & " first")
         Assert.Equal("Insert Successfully", page.Message)
         AssertInsertMode()
@@ -87,6 +88,9 @@ Public Class SubjectsTests
         Assert.Equal(descending, Find().Select(Function(r) r(1)))
         page.Post("__EVENTTARGET", "GV", "__EVENTARGUMENT", "Sort$SubjectDesc")
         Assert.Equal(named(Enumerable.Range(1, 10)), page.Rows.Select(Function(r) r(1)))
+        Dim other As New Browser
+        other.Open("subjects.aspx")
+        other.Post("txtUser", "other", "cmdLogin", "Sign in")
         page.Post("__EVENTTARGET", "GV", "__EVENTARGUMENT", "Sort$SubjectDesc")
         Assert.Equal(descending, page.Rows.Select(Function(r) r(1)))
         page.Post("__EVENTTARGET", "GV", "__EVENTARGUMENT", "Page$2")
