@@ -6,9 +6,9 @@ Public Class SubjectsTests
     Private ReadOnly page As New Browser
     Private ReadOnly prefix As String = Guid.NewGuid().ToString("N").Substring(0, 8)
 
-    Private Sub SignIn()
-        page.Open("subjects.aspx")
-        page.Post("txtUser", "tester", "cmdLogin", "Sign in")
+    Private Shared Sub SignIn(ByVal browser As Browser)
+        browser.Open("subjects.aspx")
+        browser.Post("txtUser", "tester", "cmdLogin", "Sign in")
     End Sub
 
     Private Sub Add(ByVal name As String)
@@ -47,7 +47,7 @@ Public Class SubjectsTests
 
     <Fact>
     Public Sub InsertGivesConsecutiveCodes()
-        SignIn()
+        SignIn(page)
         Add("")
         Assert.Equal("", page.Message)
         Add(prefix & " first")
@@ -63,7 +63,7 @@ Public Class SubjectsTests
 
     <Fact>
     Public Sub DuplicateNamesAreRefusedButAnUnchangedNameSaves()
-        SignIn()
+        SignIn(page)
         Add(prefix & " Name")
         Add("  " & prefix.ToUpper() & " NAME  ")
         Assert.Equal("Duplicate Record, Please Try Again!", page.Message)
@@ -74,7 +74,7 @@ Public Class SubjectsTests
 
     <Fact>
     Public Sub SearchFiltersSortsAndPages()
-        SignIn()
+        SignIn(page)
         For i = 1 To 11
             Add(prefix & " " & i.ToString("00"))
         Next
@@ -88,9 +88,7 @@ Public Class SubjectsTests
         Assert.Equal(descending, Find().Select(Function(r) r(1)))
         page.Post("__EVENTTARGET", "GV", "__EVENTARGUMENT", "Sort$SubjectDesc")
         Assert.Equal(named(Enumerable.Range(1, 10)), page.Rows.Select(Function(r) r(1)))
-        Dim other As New Browser
-        other.Open("subjects.aspx")
-        other.Post("txtUser", "other", "cmdLogin", "Sign in")
+        SignIn(New Browser)
         page.Post("__EVENTTARGET", "GV", "__EVENTARGUMENT", "Sort$SubjectDesc")
         Assert.Equal(descending, page.Rows.Select(Function(r) r(1)))
         page.Post("__EVENTTARGET", "GV", "__EVENTARGUMENT", "Page$2")
@@ -99,7 +97,7 @@ Public Class SubjectsTests
 
     <Fact>
     Public Sub PickedSubjectUpdates()
-        SignIn()
+        SignIn(page)
         Add(prefix & " old")
         Dim code = Pick()(0)(0)
         Assert.Equal(code, page.Field("TextBox1"))
@@ -113,7 +111,7 @@ Public Class SubjectsTests
 
     <Fact>
     Public Sub PickedSubjectDeletes()
-        SignIn()
+        SignIn(page)
         Add(prefix & " gone")
         Pick()
         page.Post("cmdDelete", "Delete")
@@ -123,7 +121,7 @@ Public Class SubjectsTests
 
     <Fact>
     Public Sub ResetEmptiesTheFormAndCloseHidesTheSearch()
-        SignIn()
+        SignIn(page)
         Add(prefix & " kept")
         Pick()
         page.Post("cmdReset", "Reset")
@@ -137,7 +135,7 @@ Public Class SubjectsTests
 
     <Fact>
     Public Sub RefusedInsertKeepsTheTypedName()
-        SignIn()
+        SignIn(page)
         Dim name = prefix & New String("x"c, 60)
         Add(name)
         Assert.Equal("Insert Failed", page.Message)
