@@ -1,4 +1,4 @@
-<%@ Page AutoEventWireup="false" CodeBehind="Subjects.aspx.vb" Inherits="_subjects" %>
+<%@ Page AutoEventWireup="false" CodeBehind="subjects.aspx.vb" Inherits="_subjects" %>
 <!DOCTYPE html>
 <html>
 <head runat="server"></head>
